@@ -461,6 +461,10 @@ ErrLabel:
         Guide4_Form.ShowDialog()
     End Sub
 	
+	Private Sub mCancelReceive_CancelClick() Handles mCancelReceive.CancelClick
+		CanselSend = True
+	End Sub
+	
 	Private Sub Cancel_Button_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cancel_Button.Click
 		Me.Close()
 	End Sub
@@ -509,8 +513,8 @@ ErrLabel:
             .FileName = ""
             CommonDialog1Save.FileName = ""
             .ShowReadOnly = False
-            .Filter = "s ファイル (*.s)|*.s|テキスト ファイル (*.txt)|*.txt|すべてのファイル (*.*)|*.*|"
-            CommonDialog1Save.Filter = "s ファイル (*.s)|*.s|テキスト ファイル (*.txt)|*.txt|すべてのファイル (*.*)|*.*|"
+            .Filter = "s ファイル (*.s)|*.s|テキスト ファイル (*.txt)|*.txt|すべてのファイル (*.*)|*.*"
+            CommonDialog1Save.Filter = "s ファイル (*.s)|*.s|テキスト ファイル (*.txt)|*.txt|すべてのファイル (*.*)|*.*"
             .FilterIndex = 1
             CommonDialog1Save.FilterIndex = 1
             .ShowDialog()
@@ -590,7 +594,7 @@ No_INI:
 	
 	Private Sub saveINIfile_Button_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles saveINIfile_Button.Click
 		ClearAllStatusMsg()
-		SaveINIfile(My.Application.Info.DirectoryPath + "\" + MyIni)
+		SaveINIfile(My.Application.Info.DirectoryPath + "\Resources\" + MyIni)
 		DispStatusMsg(My.Resources.MSG_INI_SAVED)
 	End Sub
 	
