@@ -22,10 +22,7 @@ Public Class DownloadTests
 		Dim console = System.Console.Out
 		System.Console.SetOut(Target)
 		Try
-			Using user As New User(answer)
-				form.ExecDownLoad_Button.PerformClick()
-				Return user.Seen
-			End Using
+			Return User.Click(form.ExecDownLoad_Button, answer)
 		Finally
 			System.Console.SetOut(console)
 		End Try

@@ -13,10 +13,7 @@ Public Class SettingsTests
 	''' Presses Change folder and answers the file dialog with answer, a message box with OK.
 	''' </summary>
 	Private Shared Function ChangeFolder(ByVal form As DownLoad_Form, ByVal answer As Func(Of Form, Boolean)) As List(Of String)
-		Using user As New User(Function(f) f.Modal AndAlso (answer(f) OrElse User.OkToAll(f)))
-			form.ChgDir_Button.PerformClick()
-			Return user.Seen
-		End Using
+		Return User.Click(form.ChgDir_Button, Function(f) f.Modal AndAlso (answer(f) OrElse User.OkToAll(f)))
 	End Function
 
 	<Fact>

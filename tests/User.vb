@@ -20,6 +20,16 @@ Friend NotInheritable Class User
 	End Sub
 
 	''' <summary>
+	''' Clicks a button of the program and answers what it then asks with answer; returns what the user saw.
+	''' </summary>
+	Public Shared Function Click(ByVal button As Button, ByVal answer As Func(Of Form, Boolean)) As List(Of String)
+		Using user As New User(answer)
+			button.PerformClick()
+			Return user.Seen
+		End Using
+	End Function
+
+	''' <summary>
 	''' OK to every wizard step and message box.
 	''' </summary>
 	Public Shared Function OkToAll(ByVal f As Form) As Boolean
