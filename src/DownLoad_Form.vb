@@ -92,6 +92,7 @@ Friend Class DownLoad_Form
 
                 If (CanselSend = True) Then
                     System.Windows.Forms.Application.DoEvents()
+                    ret = NG
                     Exit Do
                 End If
                 System.Windows.Forms.Application.DoEvents()
@@ -115,6 +116,7 @@ Friend Class DownLoad_Form
                 System.Windows.Forms.Application.DoEvents()
                 If (CanselSend = True) Then
                     System.Windows.Forms.Application.DoEvents()
+                    ret = NG
                     Exit Do
                 End If
                 System.Windows.Forms.Application.DoEvents()
@@ -198,7 +200,7 @@ Friend Class DownLoad_Form
         countAllDLfiles = totalCnt
     End Function
 	
-	Private Function countFileLine(ByRef fname As String) As Short
+	Private Function countFileLine(ByRef fname As String) As Integer
 		Dim fid As Short
 		Dim lineCNT As Integer
 		Dim sLine As String
@@ -219,7 +221,7 @@ ErrLabel:
 		
         FileClose(fid)
 		
-		countFileLine = CShort(lineCNT)
+		countFileLine = lineCNT
 	End Function
 	
 	Private Function SendFile(ByRef fname As String) As Short
@@ -276,6 +278,8 @@ ErrLabel:
         End While
 
 ErrLabel: 
+        ' An open or read error fails the file.
+        If (Err.Number <> 0) Then retcode = NG
 
         DispStatusMsg2("")
         FileClose(fid)
@@ -588,14 +592,16 @@ ErrLabel:
 
 No_INI:
         FileClose(fid)
+        DLlist.Items.Clear()
         DispStatusMsg(My.Resources.MSG_INI_NOT_FOUND)
         ReadMyIni = 1
     End Function
 	
 	Private Sub saveINIfile_Button_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles saveINIfile_Button.Click
 		ClearAllStatusMsg()
-		SaveINIfile(My.Application.Info.DirectoryPath + "\Resources\" + MyIni)
-		DispStatusMsg(My.Resources.MSG_INI_SAVED)
+		If (SaveINIfile(My.Application.Info.DirectoryPath + "\Resources\" + MyIni) = OK) Then
+			DispStatusMsg(My.Resources.MSG_INI_SAVED)
+		End If
 	End Sub
 	
 	Private Function SaveINIfile(ByRef s As String)

@@ -26,7 +26,7 @@ Module MyGlobal
 	Public Const MYUSB_RECIPIENT_DEVICE As Short = &H0S
 	Public Const MYUSB_RECIPIENT_INTERFACE As Short = &H1S
 	Public Const MYUSB_RECIPIENT_ENDPOINT As Short = &H2S
-	Public Const MYUSB_RECIPIENT_OTHER As Short = &H4S
+	Public Const MYUSB_RECIPIENT_OTHER As Short = &H3S
 	Public Const DESCRIPTOR_TYPE_DEVICE As Short = &H1S
 	Public Const DESCRIPTOR_TYPE_CONFIGURATION As Short = &H2S
 	Public Const DESCRIPTOR_TYPE_STRING As Short = &H3S

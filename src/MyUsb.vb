@@ -116,7 +116,7 @@ Module MyUsb
 
 		charStr = ""
 		For i = 0 To n - 1
-			If (bstr(i) <> &HAS) And (bstr(i) <> &H13S) Then
+			If (bstr(i) <> &HAS) And (bstr(i) <> &HDS) Then
 				charStr = charStr & Chr(bstr(i))
 			End If
 		Next

@@ -106,7 +106,8 @@ Public Class DownloadTests
 
 	<Fact>
 	Public Sub CancelInTheProgressWindowStopsTheTransfer()
-		Dim sent = Sample("ROM0.s", "LONG.s", Function(lines) Enumerable.Repeat(lines, 300).SelectMany(Function(l) l).ToArray())
+		' 33000 lines, more than a Short can count.
+		Dim sent = Sample("ROM0.s", "LONG.s", Function(lines) Enumerable.Repeat(lines, 5500).SelectMany(Function(l) l).ToArray())
 		Using form = Start("LONG.s")
 			Dim range As Integer
 			Download(form, Function(f)
@@ -116,11 +117,21 @@ Public Class DownloadTests
 							   range = progress.ProgressBar1.Maximum
 							   Return User.Press(f, "Cancel")
 						   End Function)
-			Assert.Equal(1800, range)
+			Assert.Equal(33000, range)
+			Assert.Equal(Res.ST_RESULT_NG, Window.Status(form, 0))
 			Assert.StartsWith(Target.ToString(), sent)
 			Assert.True(Target.ToString().Length < sent.Length)
 			Assert.Empty(Application.OpenForms.OfType(Of frmCansel))
 			Assert.NotEqual(0, ausb.ausb_dlwrite(MyGlobal.hUSB, ""))
+		End Using
+	End Sub
+
+	<Fact>
+	Public Sub AFileThatCannotBeReadFailsTheDownload()
+		Sample("ROM0.s", "ROM0.s")
+		Using form = Start("ROM0.s"), locked = File.Open(Path.Combine(Folder, "ROM0.s"), FileMode.Open, FileAccess.Read, FileShare.None)
+			Assert.Equal(Wizard.Concat({Res.MSG_ERR_IN_TRANSFER_FILE, "Guide4_Form"}), Download(form, AddressOf User.OkToAll))
+			Assert.Equal(Res.ST_RESULT_NG, Window.Status(form, 0))
 		End Using
 	End Sub
 

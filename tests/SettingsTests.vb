@@ -40,6 +40,14 @@ Public Class SettingsTests
 		End Using
 	End Sub
 
+	<Fact>
+	Public Sub ASaveThatFailsSaysSo()
+		Using form = Window.Start({"[FileName]", "A.s"}), locked = File.Open(Window.IniPath, FileMode.Open, FileAccess.Read, FileShare.None)
+			form.saveINIfile_Button.PerformClick()
+			Assert.Equal(Res.MSG_INI_CANNOT_SAVED, Window.Status(form, 0))
+		End Using
+	End Sub
+
 	Public Sub Dispose() Implements IDisposable.Dispose
 		Directory.Delete(Chosen, True)
 	End Sub
