@@ -46,7 +46,7 @@ Friend Class DownLoad_Form
         lastID = 0
         retcode = OK
 
-        ret = 0
+        ret = OK
         If (MyUsb.USBopen((AdrList.SelectedIndex), hUSB) = NG) Then
             MsgBox(My.Resources.MSG_CANT_CONNECT, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, My.Resources.MYNAME)
             retcode = NG
@@ -73,7 +73,7 @@ Friend Class DownLoad_Form
                 ' Asks up to three times, 500 ms apart, until the device answers 1 to request 1. A
                 ' send failure, or three other answers, leaves ret at NG and stops the whole run.
                 Do
-                    ret = MyUsb.sendRequest(&H1, sData)
+                    ret = MyUsb.sendRequest(REQ_START_DOWNLOAD, sData)
                     If (ret = NG) Then Exit Do
                     If (sData = NG) Then Exit Do
 
@@ -97,7 +97,7 @@ Friend Class DownLoad_Form
                 End If
                 System.Windows.Forms.Application.DoEvents()
 
-                ret = MyUsb.sendRequest(&H2, sData)
+                ret = MyUsb.sendRequest(REQ_CHECK_DOWNLOAD, sData)
 
                 If (ret = NG) Then Exit Do
                 block = CByte(sData / 16)
@@ -138,7 +138,7 @@ Friend Class DownLoad_Form
                 ' 3, or a block ID above the total, ends the wait. A 0 marks failure but keeps
                 ' polling. After five polls the last reply decides.
                 For retry = 0 To 4
-                    ret = MyUsb.sendRequest(&H2, sData)
+                    ret = MyUsb.sendRequest(REQ_CHECK_DOWNLOAD, sData)
 
                     statusCH = CByte(sData And &HF)
                     nowBlock = CByte(sData / 16)
@@ -245,7 +245,7 @@ ErrLabel:
                 ' Each chunk ends after a line feed and includes it, so a CR LF line is sent with
                 ' its terminator. A final line without a line feed is sent as it stands.
                 sData = sData + tmp
-                If (tmp = VB.Chr(&HA)) Then Exit While
+                If (tmp = ControlChars.Lf) Then Exit While
                 System.Windows.Forms.Application.DoEvents()
                 i = CInt(Loc(fid))
             End While
@@ -587,14 +587,14 @@ ErrLabel:
         End While
 
         FileClose(fid)
-        ReadMyIni = 0
+        ReadMyIni = OK
         Exit Function
 
 No_INI:
         FileClose(fid)
         DLlist.Items.Clear()
         DispStatusMsg(My.Resources.MSG_INI_NOT_FOUND)
-        ReadMyIni = 1
+        ReadMyIni = NG
     End Function
 	
 	Private Sub saveINIfile_Button_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles saveINIfile_Button.Click
