@@ -26,8 +26,6 @@ Friend Class DownLoad_Form
 	Dim WithEvents mCancelReceive As frmCansel
 	
 	Private Function SendAllList(ByRef lastID As Short) As Short
-		Dim status As Byte ' l=error, h=busy 0000 0000 b
-		Dim remData As Byte ' 0000 00uu b
 		Dim statusCH As Byte
 		Dim block As Byte ' 0000 xxxx b ; total block
 		Dim nowBlock As Byte ' 0000 yyyy b ; now block ID
@@ -37,7 +35,6 @@ Friend Class DownLoad_Form
 		Dim retry As Short
 		Dim i As Short
 		Dim sData As Byte
-		Dim wData As Short ' b15=1 for usb write param
 		
 		Dim cnt As Integer
 		
@@ -225,7 +222,6 @@ ErrLabel:
 	End Function
 	
 	Private Function SendFile(ByRef fname As String) As Short
-		Dim sFind As String
 		Dim sData As String
 		Dim fid As Short
 		Dim i As Integer
@@ -292,12 +288,10 @@ ErrLabel:
     ''' as failure, as in SendFile.
     ''' </summary>
     Function SendEndMsg() As Short
-        Dim sData As String
         Dim retcode As Short
 
         retcode = OK
-        sData = ""
-        If (ausb_dlwrite(hUSB, sData) <> 0) Then
+        If (ausb_dlwrite(hUSB, "") <> 0) Then
             MsgBox(My.Resources.MSG_ERR_STOP_TRANSFER, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, My.Resources.MYNAME)
             retcode = NG
         End If
@@ -425,8 +419,6 @@ ErrLabel:
         Dim scase As Integer
         Dim rt As Windows.Forms.DialogResult
 
-        Dim retcode As Short
-
         scase = 0
         ' Wizard steps work like this: OK moves on, Retry goes back one step, Cancel abandons the
         ' download, and any other result shows the same step again.
@@ -475,8 +467,6 @@ ErrLabel:
 	
 	Private Sub StartDownload()
 		Dim retcode As Short
-		Dim fid As Short
-		Dim retStr As String
         Dim lastID As Short
 
 		DisableControl()
@@ -494,8 +484,7 @@ ErrLabel:
 		If (retcode = OK) Then
             DispStatusMsg(My.Resources.ST_RESULT_OK)
         Else
-            retStr = My.Resources.ST_RESULT_NG
-            DispStatusMsg(retStr)
+            DispStatusMsg(My.Resources.ST_RESULT_NG)
             DispStatusMsg2(LoadFileName(lastID) + " " + My.Resources.ST_ERR_IN_TRANSFER_FILE)
         End If
         StopTime_Label.Text = Now
@@ -529,7 +518,7 @@ ErrLabel:
         ' "C:\fw\ROM0.s" (12 chars) less "ROM0.s" (6) less 1 gives Left 5 = "C:\fw". A cancelled
         ' dialog gives length -1; Left throws and the jump to ErrLabel keeps the old folder. Only
         ' the folder changes; the file list stays as loaded.
-        LoadFilePath = VB.Left(CommonDialog1Open.FileName, CShort(Len(CommonDialog1Open.FileName)) - (len1) - 1)
+        LoadFilePath = VB.Left(CommonDialog1Open.FileName, Len(CommonDialog1Open.FileName) - len1 - 1)
 
         ' 新しい値を設定する
         refineDispParam(LoadFilePath, CommonDialog1Open.FileName)
