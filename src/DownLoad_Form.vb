@@ -337,9 +337,9 @@ ErrLabel:
         ClearAllStatusMsg()
         retcode = ReadMyIni(iniPath, LoadFilePath, LoadFileNameList, LoadFileName, StrVer)
         If (retcode = NG) Then
-            makeDefaultINIfile()
+            setDefaultFileList()
         End If
-        ' makeDefaultINIfile sets the application folder, so this Resources fallback applies only
+        ' setDefaultFileList sets the application folder, so this Resources fallback applies only
         ' when the ini was read but had no [Directory] entry.
         If (LoadFilePath = "") Then
             LoadFilePath = My.Application.Info.DirectoryPath + "\Resources"
@@ -363,7 +363,7 @@ ErrLabel:
 
     End Sub
 	
-	Private Sub makeDefaultINIfile()
+	Private Sub setDefaultFileList()
 		
 		LoadFilePath = My.Application.Info.DirectoryPath
 		
@@ -593,13 +593,13 @@ No_INI:
 		End If
 	End Sub
 	
-	Private Function SaveINIfile(ByRef s As String)
+	Private Function SaveINIfile(ByRef iniFname As String)
 		Dim fid As Short
 		Dim i As Short
 		On Error GoTo ErrLabel
 		
 		fid = FreeFile()
-		FileOpen(fid, s, OpenMode.Output)
+		FileOpen(fid, iniFname, OpenMode.Output)
 		
 		' Writes no [Version] section, so when a file saved here is read back, spRevLabel keeps
 		' its default text.

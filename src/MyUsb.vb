@@ -41,7 +41,7 @@ Module MyUsb
 	''' <summary>
 	''' rdata stays 99 for an unknown request or a failed transfer, so check the return value first.
 	''' </summary>
-	Public Function sendRequest(ByRef x As Short, ByRef rdata As Byte) As Short
+	Public Function sendRequest(ByRef reqID As Short, ByRef rdata As Byte) As Short
 		Dim bmRT, bReq As Byte
 		Dim data() As Byte
 		Dim req() As Byte
@@ -55,7 +55,7 @@ Module MyUsb
 		rdata = 99
 		err = 1
 		result = NG
-		Select Case x
+		Select Case reqID
 			Case REQ_START_DOWNLOAD
 				' Vendor, interface and device-to-host: 40h + 01h + 80h = C1h.
 				bmRT = MYUSB_TYPEOF_REQTYPE_VENDOR + MYUSB_RECIPIENT_INTERFACE +
